@@ -1,0 +1,3 @@
+Public Class frmConfirm
+
+End Class

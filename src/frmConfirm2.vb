@@ -1,0 +1,3 @@
+Public Class frmConfirm2
+
+End Class
