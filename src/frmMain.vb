@@ -96,7 +96,7 @@ Public Class frmMain
         Try
             '辞書の登録
             Dim dicFile As FileInfo = (From f As FileInfo In files
-                                       Where f.Name.ToLower = "essamsystem.dic").FirstOrDefault
+                                       Where f.Name.ToLower = "jalnorexsystem.dic").FirstOrDefault
             If dicFile Is Nothing Then
                 Throw New Exception("JalnorexSystem.Dicファイルがありません。")
             End If

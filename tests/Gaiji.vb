@@ -30,14 +30,14 @@ Friend Module Gaiji
     End Function
 
     ''' <summary>
-    ''' actionの間に開いたモーダル画面(確認・メッセージ)にresultで答え、その種類を返す
+    ''' actionの間に開いたモーダル画面にresultで答え、確認画面はその型名を、メッセージはその見出しを返す
     ''' </summary>
     Friend Function Answer(result As DialogResult, action As Action) As List(Of String)
         Dim seen As New List(Of String)
         Using t As New Timer With {.Interval = 200}
             AddHandler t.Tick, Sub()
                                    For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList
-                                       seen.Add(f.GetType.Name)
+                                       seen.Add(If(TypeOf f Is frmConfirm OrElse TypeOf f Is frmConfirm2, f.GetType.Name, f.Text))
                                        f.DialogResult = result
                                    Next
                                End Sub
