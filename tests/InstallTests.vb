@@ -35,12 +35,13 @@ Public Class InstallTests
                 End Using
             Next
         End Using
+        Dim bytes = zip.ToArray
         Listener.Prefixes.Add(Url)
         Listener.Start()
         Call New Thread(Sub()
                             While Listener.IsListening
                                 Dim c = Listener.GetContext
-                                c.Response.OutputStream.Write(zip.ToArray, 0, CInt(zip.Length))
+                                c.Response.OutputStream.Write(bytes, 0, bytes.Length)
                                 c.Response.Close()
                             End While
                         End Sub) With {.IsBackground = True}.Start()
