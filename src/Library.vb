@@ -223,18 +223,19 @@ Public Class Library
     Private Function GetJalnorexGaijiReg() As String
 
         Try
-            Dim baseKey = RegistryKey.OpenBaseKey(RegistryHive.LocalMachine, RegistryView.Registry32)
-            Dim regkey = baseKey.OpenSubKey(RegKeyPath, False)
-            If regkey Is Nothing Then
-                Return ""
-            End If
+            Using baseKey = RegistryKey.OpenBaseKey(RegistryHive.LocalMachine, RegistryView.Registry32),
+                  regkey = baseKey.OpenSubKey(RegKeyPath, False)
+                If regkey Is Nothing Then
+                    Return ""
+                End If
 
-            Dim res As String = regkey.GetValue(RegInstall, String.Empty).ToString
-            If String.IsNullOrWhiteSpace(res) Then
-                Return ""
-            End If
+                Dim res As String = regkey.GetValue(RegInstall, String.Empty).ToString
+                If String.IsNullOrWhiteSpace(res) Then
+                    Return ""
+                End If
 
-            Return res
+                Return res
+            End Using
 
         Catch ex As Exception
             Return ""
@@ -248,13 +249,16 @@ Public Class Library
     Private Sub SetJalnorexGaijiReg(ByVal value As String)
 
         Try
-            Dim baseKey = RegistryKey.OpenBaseKey(RegistryHive.LocalMachine, RegistryView.Registry32)
-            Dim regkey = baseKey.OpenSubKey(RegKeyPath, True)
-            If regkey Is Nothing Then
-                regkey = baseKey.CreateSubKey(RegKeyPath)
-            End If
+            Using baseKey = RegistryKey.OpenBaseKey(RegistryHive.LocalMachine, RegistryView.Registry32)
+                Dim regkey = baseKey.OpenSubKey(RegKeyPath, True)
+                If regkey Is Nothing Then
+                    regkey = baseKey.CreateSubKey(RegKeyPath)
+                End If
 
-            regkey.SetValue(RegInstall, value, RegistryValueKind.String)
+                Using regkey
+                    regkey.SetValue(RegInstall, value, RegistryValueKind.String)
+                End Using
+            End Using
 
         Catch ex As Exception
 
