@@ -1,4 +1,3 @@
-Imports System.Environment
 Imports System.IO
 Imports System.IO.Compression
 Imports System.Net
@@ -51,10 +50,9 @@ Public Class Library
     ''' ファイルのダウンロード
     ''' </summary>
     Public Function DownloadFile(ByVal url As String) As String
-        Dim res As FileInfo = Nothing
         Dim fileName As String = Path.GetFileName(url)
 
-        res = New FileInfo(Path.Combine(Path.GetTempPath, "Jalnorex\_" & fileName))
+        Dim res As New FileInfo(Path.Combine(Path.GetTempPath, "Jalnorex\_" & fileName))
 
         If res.Directory.Exists = False Then
             res.Directory.Create()
